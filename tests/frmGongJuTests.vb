@@ -11,10 +11,9 @@ Public Class frmGongJuTests
 		Lay("UFDATA_101_2030", "CREATE TABLE Code (cClass TEXT, cClass_Engl TEXT);" & _
 			"INSERT INTO Code VALUES ('资产', 'Assets'), ('负债', 'Liabilities'), ('成本', 'Cost')")
 		' 102 and 103: 成本 missing and 负债 mismatched at once.
-		Lay("UFDATA_102_2030", "CREATE TABLE Code (cClass TEXT, cClass_Engl TEXT);" & _
-			"INSERT INTO Code VALUES ('资产', 'Assets'), ('负债', 'Liability')")
-		Lay("UFDATA_103_2030", "CREATE TABLE Code (cClass TEXT, cClass_Engl TEXT);" & _
-			"INSERT INTO Code VALUES ('资产', 'Assets'), ('负债', 'Liability')")
+		For Each db In New String() {"UFDATA_102_2030", "UFDATA_103_2030"}
+			Lay(db, "CREATE TABLE Code (cClass TEXT, cClass_Engl TEXT); INSERT INTO Code VALUES ('资产', 'Assets'), ('负债', 'Liability')")
+		Next
 	End Sub
 
 	Private Shared Sub Lay(ByVal db As String, ByVal sql As String)
