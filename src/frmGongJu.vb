@@ -159,7 +159,7 @@ Partial Public Class frmGongJu
 		Dim cnADO As New SqlClient.SqlConnection
 		Dim Sql As String
 
-		Dim Result As Boolean
+		Dim Result As Boolean = True
 
 		clsCN.DBName = clsGongJu.GetTongDBName(False, ZHangTaoHao, NianDu)
 		cnADO = clsCN.ConnSQL
@@ -170,7 +170,7 @@ Partial Public Class frmGongJu
 			' repair changes nothing more.
 			Sql = "UPDATE CODE SET cClass_Engl = '" & Replace(CodeEng(i), "'", "''") & "' WHERE cClass = '" & _
 				  Replace(CodeName(i), "'", "''") & "' AND cClass_Engl <> '" & Replace(CodeEng(i), "'", "''") & "'"
-			Result = clsCN.ExecSQL(Sql)
+			If clsCN.ExecSQL(Sql) = False Then Result = False
 		Next i
 		cnADO.Close()
 		XiuFu = Result

@@ -4,7 +4,7 @@ Public Class frmGongJuTests
 	Shared Sub New()
 		' Trade 工业 has three standard classes, trade 无类别 none.
 		Lay("UFSystem", "CREATE TABLE UA_Account (cAcc_Id TEXT, cEntType TEXT, cTradeKind TEXT);" & _
-			"INSERT INTO UA_Account VALUES ('101', '工业企业', '工业'), ('102', '工业企业', '工业'), ('103', '工业企业', '工业'), ('104', '工业企业', '无类别');" & _
+			"INSERT INTO UA_Account VALUES ('101', '工业企业', '工业'), ('102', '工业企业', '工业'), ('103', '工业企业', '工业'), ('104', '工业企业', '无类别'), ('105', '工业企业', '工业');" & _
 			"CREATE TABLE GL_BTrade (itrade_id INTEGER, ctrade_name TEXT); INSERT INTO GL_BTrade VALUES (1, '工业'), (2, '无类别');" & _
 			"CREATE TABLE GL_CodeClass (itrade INTEGER, cclass TEXT, cclass_engl TEXT);" & _
 			"INSERT INTO GL_CodeClass VALUES (1, '资产', 'Assets'), (1, '负债', 'Liabilities'), (1, '成本', 'Cost')")
@@ -14,6 +14,9 @@ Public Class frmGongJuTests
 		For Each db In New String() {"UFDATA_102_2030", "UFDATA_103_2030"}
 			Lay(db, "CREATE TABLE Code (cClass TEXT, cClass_Engl TEXT); INSERT INTO Code VALUES ('资产', 'Assets'), ('负债', 'Liability')")
 		Next
+		' 105: 资产 and 负债 mismatched, and the update of 资产 refused.
+		Lay("UFDATA_105_2030", "CREATE TABLE Code (cClass TEXT, cClass_Engl TEXT); INSERT INTO Code VALUES ('资产', 'Asset'), ('负债', 'Liability'), ('成本', 'Cost');" & _
+			"CREATE TRIGGER Refuse BEFORE UPDATE ON Code WHEN OLD.cClass = '资产' BEGIN SELECT RAISE(ABORT, 'refused'); END")
 	End Sub
 
 	Private Shared Sub Lay(ByVal db As String, ByVal sql As String)
@@ -81,6 +84,12 @@ Public Class frmGongJuTests
 		Assert.Equal("修复成功。", afterRepair)
 		Assert.Equal("资产=Assets;负债=Liabilities;", ReadCode("103"))
 		Assert.Equal(Missing, f.txtJieGuo.Text)
+	End Sub
+
+	<Fact>
+	Public Sub Repair_ClaimsNoSuccessWhenAnEarlierUpdateFails()
+		Dim f = Start("105", Sub(form) form.btQueDing.PerformClick())
+		Assert.NotEqual("修复成功。", f.lbMsg.Text)
 	End Sub
 
 	<Fact>
