@@ -73,7 +73,7 @@ Partial Class frmGongJu
         Me.btQueDing.Name = "btQueDing"
         Me.btQueDing.Size = New System.Drawing.Size(80, 24)
         Me.btQueDing.TabIndex = 32
-        Me.btQueDing.Text = "修 复(&E)"
+        Me.btQueDing.Text = "修 复(&R)"
         '
         'lbZHangTaoHao
         '
