@@ -21,7 +21,7 @@ Partial Public Class frmGongJu
 
 	End Sub
 
-	Private Sub frmCodeClass_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+	Private Sub frmGongJu_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         MyName = Replace(Application.ExecutablePath, ".exe", "")
         ' LastIndexOf is zero-based and Mid is one-based, so adding 2 starts just past the
         ' backslash. For example, "C:\a\tool" gives 4, and Mid from 6 returns "tool".
