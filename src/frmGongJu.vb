@@ -48,25 +48,24 @@ Partial Public Class frmGongJu
 		Dim drADO As SqlClient.SqlDataReader
 		Dim Sql As String
 
-		Dim Result As String = Nothing
-		Dim trade_kind As String = Nothing
+		Dim EntType As String = Nothing
+		Dim TradeKind As String = Nothing
 
 		clsCN.DBName = clsGongJu.GetTongDBName(True, ZHangTaoHao, NianDu)
 		cnADO = clsCN.ConnSQL
 		Sql = "SELECT cEntType, cTradeKind FROM UA_Account WHERE cAcc_Id = '" & Replace(ZHangTaoHao, "'", "''") & "'"
 		drADO = clsCN.GetDR(Sql, cnADO)
-		Result = Nothing
 		If drADO.Read = True Then
-			Result = drADO("cEntType").ToString
-			trade_kind = drADO("cTradeKind").ToString
+			EntType = drADO("cEntType").ToString
+			TradeKind = drADO("cTradeKind").ToString
 		End If
 		drADO.Close()
 		cnADO.Close()
 		Select Case Type
 			Case "1"
-				GetHangYe = Result
+				GetHangYe = EntType
 			Case "2"
-				GetHangYe = trade_kind
+				GetHangYe = TradeKind
 		End Select
 
 	End Function
