@@ -44,7 +44,7 @@ Partial Public Class frmGongJu
 	Private Function GetHangYe(ByVal ZHangTaoHao As String, ByVal Type As String) As String
 		Dim clsGongJu As New clsGongJu.clsGongJu
 
-		Dim cnADO As New SqlClient.SqlConnection
+		Dim cnADO As SqlClient.SqlConnection
 		Dim drADO As SqlClient.SqlDataReader
 		Dim Sql As String
 
@@ -72,7 +72,7 @@ Partial Public Class frmGongJu
 
     Private Function JianCe(ByVal ZHangTaoHao As String, ByVal HangYe As String) As String
         Dim clsGongJu As New clsGongJu.clsGongJu
-        Dim cnADO As New SqlClient.SqlConnection
+        Dim cnADO As SqlClient.SqlConnection
         Dim drADO As SqlClient.SqlDataReader
         Dim Sql As String
 
@@ -147,7 +147,6 @@ Partial Public Class frmGongJu
 		End If
 		lbMsg.ForeColor = OKColor
 		lbMsg.Text = "正在修复..."
-		lbMsg.ForeColor = OKColor
 
 		If XiuFu() = True Then lbMsg.Text = "修复成功。"
 	End Sub
@@ -155,7 +154,7 @@ Partial Public Class frmGongJu
 	Private Function XiuFu() As Boolean
 		Dim clsGongJu As New clsGongJu.clsGongJu
 
-		Dim cnADO As New SqlClient.SqlConnection
+		Dim cnADO As SqlClient.SqlConnection
 		Dim Sql As String
 
 		Dim Result As Boolean = True
