@@ -40,7 +40,7 @@ Public Class frmGongJuTests
 	End Function
 
 	Private Shared Function ReadCode(ByVal account As String) As String
-		clsCN.DBName = "UFDATA_" & account & "_2030"
+		clsCN.DBName = New clsGongJu.clsGongJu().GetTongDBName(False, account, "2030")
 		Using cn = clsCN.ConnSQL(), dr = clsCN.GetDR("SELECT cClass, cClass_Engl FROM Code ORDER BY cClass_Engl", cn)
 			ReadCode = ""
 			Do While dr.Read
